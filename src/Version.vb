@@ -11,10 +11,6 @@ Friend Module Version
     'File Version Information API Declares
     '
 
-    Private Declare Function GetFileVersionInfoSize Lib "Version" Alias "GetFileVersionInfoSizeA" (ByVal fileName As String, ByVal Handle As Integer) As Integer
-    Private Declare Function GetFileVersionInfo Lib "Version" Alias "GetFileVersionInfoA" (ByVal fileName As String, ByVal Handle As Integer, ByVal Length As Integer, ByVal VersionInfo As String) As Integer
-    Private Declare Function VerQueryValue Lib "Version" Alias "VerQueryValueA" (ByVal VersionInfo As String, ByVal ValueName As String, ByRef ValueText As Integer, ByRef ValueLength As Integer) As Integer
-    Private Declare Sub CopyString Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As String, ByVal Source As Integer, ByVal Length As Integer)
 
 
     '

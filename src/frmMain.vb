@@ -1,5 +1,14 @@
 Public Class frmMain
 
+    Public Sub New()
+
+        ' The designer's Checked = True saves "1" as it runs, so the saved option is read before it.
+        Dim savedTransfer As String = ProfileString(szIniName, szOptions, szTransfer)
+        InitializeComponent()
+        chkTransfer.Checked = (savedTransfer <> "0")
+
+    End Sub
+
     Private Sub frmMain_Load(sender As Object, e As EventArgs) Handles MyBase.Load
 
         ' This is a process-wide setting, so it must run before any web request in this add-in.

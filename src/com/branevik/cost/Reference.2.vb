@@ -10,6 +10,31 @@ Imports System.Xml.Serialization
 
 Namespace com.branevik.cost
     
+    Partial Public Class Service
+        
+        '''<remarks/>
+        <System.Web.Services.Protocols.SoapDocumentMethodAttribute("http://cost.branevik.com/ResetPassword", RequestNamespace:="http://cost.branevik.com/", ResponseNamespace:="http://cost.branevik.com/", Use:=System.Web.Services.Description.SoapBindingUse.Literal, ParameterStyle:=System.Web.Services.Protocols.SoapParameterStyle.Wrapped)>  _
+        Public Function ResetPassword(ByVal userName As String, ByVal secretAnswer As String) As GeneralResult
+            Dim results() As Object = Me.Invoke("ResetPassword", New Object() {userName, secretAnswer})
+            Return CType(results(0),GeneralResult)
+        End Function
+    End Class
+    
+    Partial Public Class LoginResult
+        
+        Private secretQuestionField As String
+        
+        '''<remarks/>
+        Public Property SecretQuestion() As String
+            Get
+                Return Me.secretQuestionField
+            End Get
+            Set
+                Me.secretQuestionField = value
+            End Set
+        End Property
+    End Class
+    
     ''' <summary>
     ''' Signature for handlers of the ChangePassword asynchronous completion event.
     ''' </summary>

@@ -16,7 +16,7 @@ Namespace com.branevik.cost
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Web.Services.WebServiceBindingAttribute(Name:="ServiceSoap", [Namespace]:="http://cost.branevik.com/")>  _
-    Public Class Service
+    Partial Public Class Service
         Inherits System.Web.Services.Protocols.SoapHttpClientProtocol
         
         ''' <summary>
@@ -262,7 +262,7 @@ Namespace com.branevik.cost
      System.Diagnostics.DebuggerStepThroughAttribute(),  _
      System.ComponentModel.DesignerCategoryAttribute("code"),  _
      System.Xml.Serialization.XmlTypeAttribute([Namespace]:="http://cost.branevik.com/")>  _
-    Public Class LoginResult
+    Partial Public Class LoginResult
         
         ''' <summary>
         ''' Property names in these classes are the XML element names on the wire. Renaming a

@@ -1,0 +1,8 @@
+Module Startup
+
+    Sub Main()
+        InitGlobals()
+        Application.Run(frmMain)
+    End Sub
+
+End Module

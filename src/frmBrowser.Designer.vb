@@ -1,0 +1,45 @@
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
+Partial Class frmBrowser
+    Inherits System.Windows.Forms.Form
+
+    'Form overrides dispose to clean up the component list.
+    <System.Diagnostics.DebuggerNonUserCode()> _
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        If disposing AndAlso components IsNot Nothing Then
+            components.Dispose()
+        End If
+        MyBase.Dispose(disposing)
+    End Sub
+
+    'Required by the Windows Form Designer
+    Private components As System.ComponentModel.IContainer
+
+    'NOTE: The following procedure is required by the Windows Form Designer
+    'It can be modified using the Windows Form Designer.  
+    'Do not modify it using the code editor.
+    <System.Diagnostics.DebuggerStepThrough()> _
+    Private Sub InitializeComponent()
+        Me.Browser = New System.Windows.Forms.WebBrowser()
+        Me.SuspendLayout()
+        '
+        'Browser
+        '
+        Me.Browser.Dock = System.Windows.Forms.DockStyle.Fill
+        Me.Browser.Name = "Browser"
+        Me.Browser.TabIndex = 0
+        '
+        'frmBrowser
+        '
+        Me.AutoScaleDimensions = New System.Drawing.SizeF(6.0!, 13.0!)
+        Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
+        Me.ClientSize = New System.Drawing.Size(1000, 720)
+        Me.Controls.Add(Me.Browser)
+        Me.Name = "frmBrowser"
+        Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen
+        Me.Text = "Swift Estimator"
+        Me.ResumeLayout(False)
+
+    End Sub
+    Friend WithEvents Browser As System.Windows.Forms.WebBrowser
+
+End Class
