@@ -62,14 +62,19 @@ Friend Module WinApi
     ''' <summary>Values that VerQueryValue has handed out; its "address" is an index into this list.</summary>
     Private ReadOnly queried As New List(Of String)
 
-    Public Function GetFileVersionInfoSize(ByVal fileName As String, ByVal Handle As Integer) As Integer
+    ''' <summary>The file's version information block, empty when it has no version.</summary>
+    Private Function VersionBlock(ByVal fileName As String) As String
         Dim version As String = FileVersionInfo.GetVersionInfo(fileName).FileVersion
-        Return If(String.IsNullOrEmpty(version), 0, ("FileVersion=" & version).Length)
+        Return If(String.IsNullOrEmpty(version), "", "FileVersion=" & version)
+    End Function
+
+    Public Function GetFileVersionInfoSize(ByVal fileName As String, ByVal Handle As Integer) As Integer
+        Return VersionBlock(fileName).Length
     End Function
 
     Public Function GetFileVersionInfo(ByVal fileName As String, ByVal Handle As Integer, ByVal Length As Integer, ByRef VersionInfo As String) As Integer
-        Dim block As String = "FileVersion=" & FileVersionInfo.GetVersionInfo(fileName).FileVersion
-        If block.Length > Length Then Return 0
+        Dim block As String = VersionBlock(fileName)
+        If block = "" OrElse block.Length > Length Then Return 0
         VersionInfo = block & VersionInfo.Substring(block.Length)
         Return 1
     End Function
