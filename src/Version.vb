@@ -23,24 +23,24 @@ Friend Module Version
     '
     ' Kludges:
     '
-    Public Const MinTraVersion As Double = 4.5
+    Public Const MinTraVersion As String = "4.5"
     Public Function EnsureTraVersion() As Boolean
 
-        Dim Answer As Double
+        Dim Answer As System.Version
         ' Compare current TRA version to TRA.EXE version
         Answer = FileVersion(AddDirSep(ProfileString(szTraIni, "Directories", "AppDir")) & "Tra.exe")
 
-        EnsureTraVersion = (Answer >= MinTraVersion)
+        EnsureTraVersion = (Answer >= New System.Version(MinTraVersion))
 
     End Function
 
     '
     ' Purpose: Gets the major and minor version number of the given file
     ' Inputs : the fully qualified file name
-    ' Returns: The major and minor version numbers of the file as a number.  Version 0 denotes an error
+    ' Returns: The major and minor version numbers of the file.  Version 0.0 denotes an error
     ' Kludges: None
     '
-    Private Function FileVersion(ByVal File As String) As Double
+    Private Function FileVersion(ByVal File As String) As System.Version
 
         Dim FileLen As Integer
         Dim FileVerStr As String
@@ -54,7 +54,7 @@ Friend Module Version
 
 
         ' Default return value
-        FileVersion = 0
+        FileVersion = New System.Version(0, 0)
 
         On Error GoTo L0
 
@@ -80,11 +80,11 @@ Friend Module Version
         If pos Then pos = InStr(pos + 1, buf, ".")
         If pos Then buf = Left(buf, pos - 1)
 
-        FileVersion = buf
+        FileVersion = New System.Version(buf)
         Exit Function
 
 L0:
-        FileVersion = 0
+        FileVersion = New System.Version(0, 0)
 
     End Function
 

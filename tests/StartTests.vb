@@ -30,6 +30,27 @@ Public Class StartTests
         Assert.Equal({Title & ": " & message}, Shown)
     End Sub
 
+    <Theory>
+    <InlineData("4.10.0.0", "en-US", True)>
+    <InlineData("1.0.0.0", "de-DE", False)>
+    Public Sub VersionCheckTakesMinorVersionAsAWholeNumberInAnyCulture(ByVal version As String, ByVal culture As String, ByVal accepted As Boolean)
+        Dim traDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(WinDir, "tra")).FullName
+        Dim tra As Reflection.Emit.AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(
+            New Reflection.AssemblyName("Tra") With {.Version = New System.Version(version)}, Reflection.Emit.AssemblyBuilderAccess.Save, traDir)
+        tra.DefineDynamicModule("Tra", "Tra.exe")
+        tra.DefineVersionInfoResource()
+        tra.Save("Tra.exe")
+        WriteTraIni(traDir)
+        InitGlobals()
+        Dim cultureBefore As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+        Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
+        Try
+            Assert.Equal(accepted, EnsureTraVersion())
+        Finally
+            Threading.Thread.CurrentThread.CurrentCulture = cultureBefore
+        End Try
+    End Sub
+
     <Fact>
     Public Sub TransferOptionIsSavedOnEveryToggleAndShownOnTheNextOpen()
         StartTra()
