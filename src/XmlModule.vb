@@ -96,6 +96,8 @@ Module XmlModule
             ' Detail rows on the main form run from 64 to 81.
             detailLine = LineCount
             detailMax = LineLast
+            bDetail = False
+            bOpenAddendum = False
 
             Dim nDetail As Integer
 
@@ -309,6 +311,7 @@ Module XmlModule
 
                 End Select
             Next
+            CloseDetail()
 
         Else
 
@@ -389,6 +392,8 @@ MapTo1007_Error:
 
             detailLine = LineCount
             detailMax = LineLast
+            bDetail = False
+            bOpenAddendum = False
 
             Dim nDetail As Integer
 
@@ -507,6 +512,7 @@ MapTo1007_Error:
 
                 End Select
             Next
+            CloseDetail()
 
         Else
 
@@ -1011,6 +1017,7 @@ AddDetail_Error:
 
         style1Area = CSng(costXml.Style1Width) * CSng(costXml.Style1Length)
         style2Area = CSng(costXml.Style2Width) * CSng(costXml.Style2Length)
+        tagArea = 0
 
         For Each g As RE7EstimateGroup In costXml.Group
             If g.GroupTypeID = "10" Then
@@ -1032,10 +1039,10 @@ AddDetail_Error:
         If bOpenAddendum Then Return False
 
         If HasAddendum("1007A") Then
+            ' frmID is switched only so that SetField writes the header onto the addendum, and
+            ' it is restored so later SetField calls reach the main form again.
+            Dim sv As String = frmID
             Try
-                ' frmID is switched only so that SetField writes the header onto the addendum, and
-                ' it is restored so later SetField calls reach the main form again.
-                Dim sv As String = frmID
                 frmID = "1007A"
                 RunMacro("Launch(""" & frmID & """)")
 
@@ -1057,6 +1064,7 @@ AddDetail_Error:
 
                 bOpenAddendum = True
             Catch ex As Exception
+                frmID = sv
                 If bIDE Then Stop
             End Try
         End If

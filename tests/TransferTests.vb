@@ -19,6 +19,11 @@ Public Class TransferTests
         If report Is Nothing Then report = StartTra()
         InitGlobals()
         ResetMapping()
+        Return TransferAgain(estimate, steps)
+    End Function
+
+    ''' <summary>Another transfer in the same run of the program, after the first.</summary>
+    Private Function TransferAgain(ByVal estimate As String, ParamArray steps() As Action) As String()
         RunUi(Sub() Forms.frmBrowser.TransferEstimate(estimate), steps)
         Return IO.File.ReadAllLines(report)
     End Function
@@ -35,6 +40,22 @@ Public Class TransferTests
                        <ResultLine CustomID="24" Description="Local multiplier" Total="1.1"/>
                    </EstimateResult>
                </RE7Estimate>
+    End Function
+
+    Private Shared Function Manufactured() As XElement
+        Return <RE7Estimate ConstTypeID="2" PropertyOwner="J. Doe" QualityValue="2" ConditionValue="3" Style1ID="13"
+                   Style1Width="14" Style1Length="60" TotalFloorArea="900">
+                   <Group GroupID="1" GroupTypeID="1"><System SystemID="1"><Component ComponentID="190" Percent="100"/></System></Group>
+                   <Group GroupTypeID="10" TagalongWidth="8" TagalongLength="10"/>
+                   <EstimateResult ResultType="2">
+                       <ResultLine CustomID="17" Unit="920" Cost="60" Total="55200"/>
+                       <ResultLine CustomID="25" Description="A&amp;T" Total="1.25"/>
+                   </EstimateResult>
+               </RE7Estimate>
+    End Function
+
+    Private Shared Function Details(ByVal count As Integer) As XElement()
+        Return (From n In Enumerable.Range(1, count) Select <ResultLine CustomID="0" DetailLevel="1" Description=<%= "Detail " & n %> Unit="1" Cost="2" Total="2"/>).ToArray()
     End Function
 
     Private Shared Sub AssertHas(ByVal lines() As String, ParamArray expected() As String)
@@ -57,16 +78,7 @@ Public Class TransferTests
 
     <Fact>
     Public Sub ManufacturedEstimateFillsThe1007MHAndTheMFHForm()
-        Dim lines() As String = Transfer(
-            <RE7Estimate ConstTypeID="2" PropertyOwner="J. Doe" QualityValue="2" ConditionValue="3" Style1ID="13"
-                Style1Width="14" Style1Length="60" TotalFloorArea="900">
-                <Group GroupID="1" GroupTypeID="1"><System SystemID="1"><Component ComponentID="190" Percent="100"/></System></Group>
-                <Group GroupTypeID="10" TagalongWidth="8" TagalongLength="10"/>
-                <EstimateResult ResultType="2">
-                    <ResultLine CustomID="17" Unit="920" Cost="60" Total="55200"/>
-                    <ResultLine CustomID="25" Description="A&amp;T" Total="1.25"/>
-                </EstimateResult>
-            </RE7Estimate>.ToString())
+        Dim lines() As String = Transfer(Manufactured().ToString())
         Assert.Empty(Shown)
         AssertHas(lines, "Execute=[RunMacro(Launch(""1007MH""))]", "1007MH|8|1=J. Doe", "1007MH|12|2=Fair", "1007MH|12|3=920",
                   "1007MH|13|1=Singlewide 91.30%, Tagalong 0.00%", "1007MH|14|1=Vinyl Lap 100%", "1007MH|37|1=920", "1007MH|49|2=1.25",
@@ -75,11 +87,23 @@ Public Class TransferTests
 
     <Fact>
     Public Sub DetailRowsPastTheFormOpenThe1007AAddendum()
-        Dim details = From n In Enumerable.Range(1, 20) Select <ResultLine CustomID="0" DetailLevel="1" Description=<%= "Detail " & n %> Unit="1" Cost="2" Total="2"/>
-        Dim lines() As String = Transfer(SiteBuilt(details.ToArray()).ToString())
+        Dim lines() As String = Transfer(SiteBuilt(Details(20)).ToString())
         Assert.Empty(Shown)
         AssertHas(lines, "1007|64|1=Detail 1", "1007|81|1=Detail 18", "1007|81|4=2", "Execute=[RunMacro(Launch(""1007A""))]",
                   "1007A|6|1=J. Doe", "1007A|13|1=Detail 19", "1007A|14|1=Detail 20", "1007A|15|1=Total for line 8", "1007A|15|4=9000")
+    End Sub
+
+    <Theory>
+    <InlineData("manufactured", "1007MH|12|3=920")>
+    <InlineData("addendum", "1007A|13|1=Detail 19")>
+    <InlineData("detail last", "1007|65|1=Total for line 24")>
+    Public Sub MappingAgainInTheSameRunWritesTheSameFields(ByVal estimate As String, ByVal expected As String)
+        Dim xml As XElement = If(estimate = "manufactured", Manufactured(), SiteBuilt(Details(If(estimate = "addendum", 20, 0))))
+        If estimate = "detail last" Then xml.Element("EstimateResult").Add(Details(1))
+        Dim first() As String = Transfer(xml.ToString())
+        AssertHas(first, expected)
+        Dim again() As String = TransferAgain(xml.ToString())
+        Assert.Equal(first.Where(Function(line) Not line.StartsWith("Execute=")), again.Where(Function(line) Not line.StartsWith("Execute=")))
     End Sub
 
     <Fact>
