@@ -39,7 +39,7 @@ Friend Module DdeModule
     End Function
 
     Public Function StartDDE() As Boolean
-        ' Any error jumps to the end label and returns False without a message.
+        ' Any error jumps to the end label, which reports it and returns False.
         On Error GoTo FaultyTower
 
         DDE = New TraOleWrapper
@@ -70,6 +70,11 @@ Friend Module DdeModule
             MsgBox(AppraisalApp & " is not running.", MsgBoxStyle.Information, My.Application.Info.Title)
         End If
 FaultyTower:
+        If Err.Number Then
+            formList = String.Empty
+            MsgBox("Unable to establish DDE conversation with " & AppraisalApp & "." & vbLf & Err.Description, _
+                MsgBoxStyle.Critical, My.Application.Info.Title)
+        End If
     End Function
 
     Public Function UserSezOk(ByVal codeSource As String) As Boolean

@@ -32,8 +32,7 @@ Public Class frmResetPass
         If Globals.CostObj.SecretQuestion <> "" Then
             txtQuestion.Text = Globals.CostObj.SecretQuestion
         Else
-            ' The relative path resolves against the process's current working directory.
-            Dim cfg As VendorConfig = Branevik.Lib.Gui.VendorConfig.DeserializeFromXml(".\VendorConfig.xml")
+            Dim cfg As VendorConfig = Branevik.Lib.Gui.VendorConfig.DeserializeFromXml(Application.StartupPath & "\VendorConfig.xml")
             MsgBox("Sorry, there is no password recovery information for your username." & vbCrLf _
                 & "Please contact technical support at " & cfg.CompanyTechPhone & ".", MsgBoxStyle.Critical, "Password Reset Error")
             Me.Close()
