@@ -15,17 +15,24 @@ Public Class StartTests
         Assert.Empty(Shown)
     End Sub
 
+    ''' <summary>Writes a Tra.exe of the given file version and points TRA.INI at it.</summary>
+    Private Sub InstallTra(ByVal version As String)
+        Dim traDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(WinDir, "tra")).FullName
+        Dim tra As Reflection.Emit.AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(
+            New Reflection.AssemblyName("Tra") With {.Version = New System.Version(version)}, Reflection.Emit.AssemblyBuilderAccess.Save, traDir)
+        tra.DefineDynamicModule("Tra", "Tra.exe")
+        tra.DefineVersionInfoResource()
+        tra.Save("Tra.exe")
+        WriteTraIni(traDir)
+    End Sub
+
     <Theory>
     <InlineData("not running", "TRA Appraisals is not running.")>
     <InlineData("no report", "There is no report open in TRA Appraisals")>
     <InlineData("version 1.0", "Version 4.5 or higher of TRA Appraisals is required to use TRA Marshal & Swift Estimator")>
     Public Sub StartReportsAFailedCheckAndCloses(ByVal tra As String, ByVal message As String)
         If tra <> "not running" Then StartTra(withReport:=(tra <> "no report"))
-        If tra = "version 1.0" Then
-            Dim oldTra As String = IO.Directory.CreateDirectory(IO.Path.Combine(WinDir, "old")).FullName
-            IO.File.Copy(IO.Path.Combine(Bin, "Branevik.Lib.dll"), IO.Path.Combine(oldTra, "Tra.exe"))
-            WriteTraIni(oldTra)
-        End If
+        If tra = "version 1.0" Then InstallTra("1.0.0.0")
         RunUi(AddressOf Startup.Main)
         Assert.Equal({Title & ": " & message}, Shown)
     End Sub
@@ -34,13 +41,7 @@ Public Class StartTests
     <InlineData("4.10.0.0", "en-US", True)>
     <InlineData("1.0.0.0", "de-DE", False)>
     Public Sub VersionCheckTakesMinorVersionAsAWholeNumberInAnyCulture(ByVal version As String, ByVal culture As String, ByVal accepted As Boolean)
-        Dim traDir As String = IO.Directory.CreateDirectory(IO.Path.Combine(WinDir, "tra")).FullName
-        Dim tra As Reflection.Emit.AssemblyBuilder = AppDomain.CurrentDomain.DefineDynamicAssembly(
-            New Reflection.AssemblyName("Tra") With {.Version = New System.Version(version)}, Reflection.Emit.AssemblyBuilderAccess.Save, traDir)
-        tra.DefineDynamicModule("Tra", "Tra.exe")
-        tra.DefineVersionInfoResource()
-        tra.Save("Tra.exe")
-        WriteTraIni(traDir)
+        InstallTra(version)
         InitGlobals()
         Dim cultureBefore As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
         Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo(culture)
