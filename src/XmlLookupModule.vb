@@ -1,6 +1,6 @@
 Imports Branevik.Lib.Tra.Core.Util
 
-Module XmL8Module
+Module XmlLookupModule
     ''' <summary>
     ''' Looks up a cost adjustment property by name. The first adjustment with Override "2" and a
     ''' non-empty value wins. Otherwise the Override "0" value is used, even when it is empty.
