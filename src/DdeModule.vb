@@ -40,7 +40,7 @@ Friend Module DdeModule
 
     Public Function StartDDE() As Boolean
         ' Any error jumps to the end label, which reports it and returns False.
-        On Error GoTo FaultyTower
+        On Error GoTo ErrorHandler
 
         DDE = New TraOleWrapper
         If DDE Is Nothing Then
@@ -69,7 +69,7 @@ Friend Module DdeModule
         Else
             MsgBox(AppraisalApp & " is not running.", MsgBoxStyle.Information, My.Application.Info.Title)
         End If
-FaultyTower:
+ErrorHandler:
         If Err.Number Then
             formList = String.Empty
             MsgBox("Unable to establish DDE conversation with " & AppraisalApp & "." & vbLf & Err.Description, _

@@ -23,7 +23,7 @@ Public Module Util
     Private Declare Function GetFileVersionInfoSize Lib "Version" Alias "GetFileVersionInfoSizeA" (ByVal fileName As String, ByVal Handle As Integer) As Integer
     Private Declare Function GetFileVersionInfo Lib "Version" Alias "GetFileVersionInfoA" (ByVal fileName As String, ByVal Handle As Integer, ByVal Length As Integer, ByVal VersionInfo As String) As Integer
     Private Declare Function VerQueryValue Lib "Version" Alias "VerQueryValueA" (ByVal VersionInfo As String, ByVal ValueName As String, ByRef ValueText As Integer, ByRef ValueLength As Integer) As Integer
-    Private Declare Sub CopyString Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As String, ByVal Sourcse As Integer, ByVal Length As Integer)
+    Private Declare Sub CopyString Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As String, ByVal Source As Integer, ByVal Length As Integer)
     Public Declare Sub CopyToInteger Lib "kernel32" Alias "RtlMoveMemory" (ByVal Destination As Integer, ByVal Source As Byte, ByVal Length As Integer)
 
     Public Declare Function ShellExecute Lib "shell32" Alias "ShellExecuteA" (ByVal hwnd As Integer, ByVal Op As String, ByVal Operand As String, ByVal Params As String, ByVal Folder As String, ByVal nShowCmd As Integer) As Integer

@@ -11,9 +11,9 @@ Module XmlLookupModule
         Try
             For Each adjustment As RE7EstimateCostAdj In XmlModule.costXml.CostAdj
                 If adjustment.Override = "2" Then
-                    Dim property1 As Reflection.PropertyInfo = adjustment.GetType.GetProperty(attrName)
-                    If property1 IsNot Nothing Then
-                        Dim value As String = property1.GetValue(adjustment, Nothing)
+                    Dim prop As Reflection.PropertyInfo = adjustment.GetType.GetProperty(attrName)
+                    If prop IsNot Nothing Then
+                        Dim value As String = prop.GetValue(adjustment, Nothing)
                         If value IsNot Nothing AndAlso value.Length > 0 Then Return value
                     End If
                 ElseIf adjustment.Override = "0" Then
@@ -23,9 +23,9 @@ Module XmlLookupModule
                 End If
             Next adjustment
             If adjDefault IsNot Nothing Then
-                Dim _property As Reflection.PropertyInfo = adjDefault.GetType.GetProperty(attrName)
-                If _property IsNot Nothing Then
-                    Dim value As String = _property.GetValue(adjDefault, Nothing)
+                Dim prop As Reflection.PropertyInfo = adjDefault.GetType.GetProperty(attrName)
+                If prop IsNot Nothing Then
+                    Dim value As String = prop.GetValue(adjDefault, Nothing)
                     If value IsNot Nothing Then Return value
                 End If
             End If

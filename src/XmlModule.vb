@@ -588,20 +588,20 @@ MapToMH_Error:
                 ' poked is the area-weighted average. Rows (factor 1, 100 sf, 20) and (factor 0,
                 ' 50 sf, 10) give 2500 over 150 sf, or 16.67 each.
                 For lnum = 39 To 41
-                    Dim factor1 As Single = Val(FieldContents(lnum.ToString & "|2"))
-                    Dim factor2 As Single = Val(FieldContents(lnum.ToString & "|3"))
+                    Dim factor As Single = Val(FieldContents(lnum.ToString & "|2"))
+                    Dim area As Single = Val(FieldContents(lnum.ToString & "|3"))
                     unitcost = Val(FieldContents(lnum.ToString & "|4"))
 
-                    If factor1 <> 0 Then
-                        unitcost = unitcost * factor1
+                    If factor <> 0 Then
+                        unitcost = unitcost * factor
                     End If
 
                     If regmult <> 0 Then
                         unitcost = unitcost * regmult
                     End If
 
-                    totalArea += factor2
-                    derivedcost += factor2 * unitcost
+                    totalArea += area
+                    derivedcost += area * unitcost
                 Next
                 DDE.Poke("LQ,5001,003,1,QTY,G3,~DESCRIPTION", "BSMT")
                 DDE.Poke("LQ,5001,003,1,QTY,G3,~SQFT", totalArea.ToString)
@@ -629,20 +629,20 @@ MapToMH_Error:
                 derivedcost = 0
 
                 For lnum = 46 To 48
-                    Dim factor1 As Single = Val(FieldContents(lnum.ToString & "|2"))
-                    Dim factor2 As Single = Val(FieldContents(lnum.ToString & "|3"))
+                    Dim factor As Single = Val(FieldContents(lnum.ToString & "|2"))
+                    Dim area As Single = Val(FieldContents(lnum.ToString & "|3"))
                     unitcost = Val(FieldContents(lnum.ToString & "|4"))
 
-                    If factor1 <> 0 Then
-                        unitcost = unitcost * factor1
+                    If factor <> 0 Then
+                        unitcost = unitcost * factor
                     End If
 
                     If regmult <> 0 Then
                         unitcost = unitcost * regmult
                     End If
 
-                    totalArea += factor2
-                    derivedcost += factor2 * unitcost
+                    totalArea += area
+                    derivedcost += area * unitcost
                 Next
                 DDE.Poke("LQ,5001,005,C,QTY,G3,~SQFT", totalArea.ToString)
                 If totalArea <> 0 Then
@@ -736,14 +736,14 @@ MapToMH_Error:
 
                     nLine = 40
                     Do
-                        Dim f1 As Single = Val(FieldContents(nLine.ToString & "|2"))
-                        Dim f2 As Single = Val(FieldContents(nLine.ToString & "|3"))
+                        Dim factor As Single = Val(FieldContents(nLine.ToString & "|2"))
+                        Dim area As Single = Val(FieldContents(nLine.ToString & "|3"))
                         Dim uc As Single = Val(FieldContents(nLine.ToString & "|4"))
-                        If f1 <> 0 Then
-                            uc = uc * f1
+                        If factor <> 0 Then
+                            uc = uc * factor
                         End If
-                        totalArea += f2
-                        derivedcost += f2 * uc
+                        totalArea += area
+                        derivedcost += area * uc
                         nLine += 1
                     Loop Until nLine > 42
                     If totalArea Then
@@ -769,14 +769,14 @@ MapToMH_Error:
 
                     nLine = 45
                     Do
-                        Dim f1 As Single = Val(FieldContents(nLine.ToString & "|2"))
-                        Dim f2 As Single = Val(FieldContents(nLine.ToString & "|3"))
+                        Dim factor As Single = Val(FieldContents(nLine.ToString & "|2"))
+                        Dim area As Single = Val(FieldContents(nLine.ToString & "|3"))
                         Dim uc As Single = Val(FieldContents(nLine.ToString & "|4"))
-                        If f1 <> 0 Then
-                            uc = uc * f1
+                        If factor <> 0 Then
+                            uc = uc * factor
                         End If
-                        totalArea += f2
-                        derivedcost += f2 * uc
+                        totalArea += area
+                        derivedcost += area * uc
                         nLine += 1
                     Loop Until nLine > 47
                     If totalArea Then
