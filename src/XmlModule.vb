@@ -693,8 +693,6 @@ MapToMH_Error:
             If HasAddendum("MFH") Then
 
                 totalArea = Val(FieldContents("36|2"))
-                If totalArea <> 0 Then
-                End If
 
                 Dim multiplier As Single = 1
                 totalArea = Val(FieldContents("49|2"))

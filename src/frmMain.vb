@@ -22,7 +22,7 @@ Public Class frmMain
         End If
 
         If Not EnsureTraVersion() Then
-            ReportError("Version " + CStr(4.5) + " or higher of " & AppraisalApp & " is required to use " + Title, True)
+            ReportError("Version " + MinTraVersion + " or higher of " & AppraisalApp & " is required to use " + Title, True)
             Me.Close()
             Exit Sub
         End If
@@ -135,8 +135,6 @@ Public Class frmMain
                 MessageBox.Show(Me, message, "Notice", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
 
-            Dim ClasscardStreet As String = Replace(Replace(UCase(txtState.Text), ".", ""), " ", "")
-
             frmBrowser.Browser.AllowWebBrowserDrop = False
             Try
                 frmBrowser.Browser.Navigate(CostObj.TokenURL)
@@ -160,7 +158,7 @@ Public Class frmMain
     Private Sub chkTransfer_CheckedChanged(sender As Object, e As EventArgs) Handles chkTransfer.CheckedChanged
 
         ' Saved on every toggle as "1" or "0".
-        WriteProfileString(szIniName, "Options", "TransferToCostApproach", IIf(chkTransfer.Checked, "1", "0"))
+        WriteProfileString(szIniName, szOptions, szTransfer, IIf(chkTransfer.Checked, "1", "0"))
 
     End Sub
 
