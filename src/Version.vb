@@ -8,12 +8,6 @@
 Friend Module Version
 
     '
-    'File Version Information API Declares
-    '
-
-
-
-    '
     ' Purpose: To check given the specified TRA.INI if
     ' the TRA.EXE is of a specified minimum version
     '

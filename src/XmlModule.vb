@@ -1127,8 +1127,7 @@ AddDetail_Error:
     Private Sub RunMacro(ByVal macro As String)
 
         ' Macros are sent as "[RunMacro(...)]" DDE command strings.
-        Dim s As String = "[RunMacro(" & macro & ")]"
-        DDE.Execute(s)
+        DDE.Execute("[RunMacro(" & macro & ")]")
 
     End Sub
 
